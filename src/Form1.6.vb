@@ -414,7 +414,7 @@ Partial Public Class Form1
         FilePut(1, simroot, 7)
         FilePut(1, Путь_к_планам, 8)
         FilePut(1, Больше_не_показывать_про_стоянку, 9)
-        FilePut(1, TextBox_AircraftPath.Text, 10)
+        FilePut(1, AircraftPath, 10)
 
 
         FileClose(1)
