@@ -367,8 +367,8 @@ Partial Public Class Form1
             Exit Sub
         End If
 
-        TextBox_LM.Text = OpenFileDialog3.FileName
-        LoadManager_path = OpenFileDialog3.FileName
+        TextBox_NAV_DATA.Text = OpenFileDialog3.FileName
+        файл_NAV_DATA = OpenFileDialog3.FileName
         Button_Сохранить.Enabled = True
     End Sub
 

@@ -305,8 +305,8 @@ Partial Public Class Form1
     End Sub
 
     Private Sub TextBox_топливо_TextChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_топливо.TextChanged
-        вес_фактический = 143000 + Val(TextBox_Total_load.Text) + Val(TextBox_топливо.Text)
-        If вес_фактический < 336000 Then
+        вес_фактический = 241720 + Val(TextBox_Total_load.Text) + Val(TextBox_топливо.Text)
+        If вес_фактический < 430000 Then
             обновление_диаграммы()
         Else
             ' Setting the text re-enters this handler with 10000, so the limit is checked again
