@@ -25,4 +25,104 @@ Public Class JobTests
             Assert.Equal(t.Aircraft, t.Control("TextBox_AircraftPath").Text.Replace("\", "/"))
         End Using
     End Sub
+
+    <Fact>
+    Public Sub Loading_GrossWeightIsEmptyWeightPlusLoadPlusFuel()
+        Using t As New Tablet()
+            t.Start()
+            t.Control("TextBox_Total_load").Text = "20000"
+            t.Control("TextBox_топливо").Text = "30000"
+            Assert.Equal("291720", t.Control("TextBox_взлетный_вес").Text)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlightPlan_QualifyingPlanGetsBriefingCivaFilesAndAnApproachPerRunway()
+        Using t As New Tablet()
+            t.Start()
+            t.Field("PLN") = t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
+            t.Form.Создаем_Html()
+
+            Dim page As String = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            Assert.Contains("<td><b>OKLUN</b></td>", page)
+            Assert.Contains("<td><b>603 (326nm)</b></td>", page)
+            Assert.Contains("(<b>PL</b>) 335 kHz.", page)
+            Assert.DoesNotContain("were not calculated", page)
+            Assert.Equal({"1 N 55*58,4 E 037*24,9", "2 N 57*12,0 E 034*54,0", "3 N 58*48,0 E 031*42,0", "4 N 59*48,0 E 030*15,8"},
+                         File.ReadAllLines(t.Sim & "Civa/ADEU/MAIN_PLAN.AWC"))
+            For Each runway As String In {"10L", "28R", "10R", "28L"}
+                Assert.Contains("Approach to the runway " & runway, page)
+                Assert.EndsWith(" N 59*48,0 E 030*15,8", File.ReadAllLines(t.Sim & "Civa/ADEU/APPROACH_" & runway & ".AWC").Last())
+            Next
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlightPlan_PlanThatDoesNotQualifyGetsTheReasonAndNoApproach()
+        Using t As New Tablet()
+            t.Start()
+            t.Field("PLN") = t.Plan("low.PLN", 25000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
+            t.Form.Создаем_Html()
+            Dim page As String = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            Assert.Contains("Flight level below 30,000 feet.", page)
+            Assert.DoesNotContain("Number of WPs", page)
+            Assert.Equal({"MAIN_PLAN.AWC"}, Directory.GetFiles(t.Sim & "Civa/ADEU").Select(AddressOf Path.GetFileName))
+
+            Dim points As New List(Of String) From {Tablet.UUEE}
+            For i As Integer = 1 To 8
+                points.Add("P" & i & "|N" & (55 + i \ 2) & "° " & (i Mod 2) * 30 & "' 0.00""|E" & (37 - i) & "° 0' 0.00""")
+            Next
+            points.Add(Tablet.ULLI)
+            t.Field("PLN") = t.Plan("long.PLN", 33000, points.ToArray())
+            t.Form.Создаем_Html()
+            page = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            Assert.Contains("Number of WPs more than 9.", page)
+            Assert.DoesNotContain("Flight level below", page)
+            Assert.Equal({"MAIN_PLAN.AWC"}, Directory.GetFiles(t.Sim & "Civa/ADEU").Select(AddressOf Path.GetFileName))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub ReturnFlight_ReversesThePlanFromGate1AtTheGivenLevel()
+        Using t As New Tablet()
+            t.Start()
+            t.Field("PLN") = t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
+            t.Form.Создаем_Html()
+            t.Form.Создаем_обратный_план(35000)
+
+            Dim back As String = t.Root & "/plans/IFR Pulkovo to Sheremetyevo.PLN"
+            Assert.Equal(back, CStr(t.Field("PLN")).Replace("\", "/"))
+            Dim lines() As String = File.ReadAllLines(back).Select(Function(l) l.Trim()).ToArray()
+            Assert.Contains("<DepartureID>ULLI</DepartureID>", lines)
+            Assert.Contains("<DestinationID>UUEE</DestinationID>", lines)
+            Assert.Contains("<DeparturePosition>GATE 1</DeparturePosition>", lines)
+            Assert.Contains("<CruisingAlt>35000</CruisingAlt>", lines)
+            Assert.Equal({"<ICAOIdent>ULLI</ICAOIdent>", "<ICAOIdent>OKLUN</ICAOIdent>", "<ICAOIdent>TEPVI</ICAOIdent>", "<ICAOIdent>UUEE</ICAOIdent>"},
+                         lines.Where(Function(l) l.StartsWith("<ICAOIdent>")))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub Settings_SavedPathsAreLoadedAtTheNextStart()
+        Using t As New Tablet()
+            t.Start()
+            Dim otherAircraft As String = t.Root & "/other/CS_L-1011"
+            Directory.CreateDirectory(otherAircraft)
+            File.WriteAllText(otherAircraft & "/Aircraft.cfg", "kb_checklists=" & vbCrLf)
+            t.Field("LoadManager_path") = t.Root & "/lm/ace_1011.exe"
+            t.Field("файл_NAV_DATA") = t.Root & "/nav/ARPT_RWY.dat"
+            t.Field("Путь_к_планам") = t.Root & "/plans/"
+            t.Field("AircraftPath") = otherAircraft
+            t.Control("TabControl1").GetType().GetProperty("SelectedIndex").SetValue(t.Control("TabControl1"), 3)
+            t.Control("Button_Сохранить").Enabled = True
+            CType(t.Control("Button_Сохранить"), Button).PerformClick()
+            Assert.Contains("kb_checklists=l1011_check", File.ReadAllText(otherAircraft & "/Aircraft.cfg"))
+
+            t.Start()
+            Assert.Equal(t.Root & "/lm/ace_1011.exe", t.Control("TextBox_LM").Text)
+            Assert.Equal(t.Root & "/nav/ARPT_RWY.dat", t.Control("TextBox_NAV_DATA").Text)
+            Assert.Equal(t.Root & "/plans/", t.Control("TextBox_путь_к_планам").Text)
+            Assert.Equal(otherAircraft, t.Control("TextBox_AircraftPath").Text)
+        End Using
+    End Sub
 End Class
