@@ -113,7 +113,7 @@ Public Class JobTests
             t.Field("файл_NAV_DATA") = t.Root & "/nav/ARPT_RWY.dat"
             t.Field("Путь_к_планам") = t.Root & "/plans/"
             t.Field("AircraftPath") = otherAircraft
-            t.Control("TabControl1").GetType().GetProperty("SelectedIndex").SetValue(t.Control("TabControl1"), 3)
+            CType(t.Control("TabControl1"), TabControl).SelectedIndex = 3
             t.Control("Button_Сохранить").Enabled = True
             CType(t.Control("Button_Сохранить"), Button).PerformClick()
             Assert.Contains("kb_checklists=l1011_check", File.ReadAllText(otherAircraft & "/Aircraft.cfg"))
