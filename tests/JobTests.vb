@@ -3,8 +3,6 @@ Imports L1011FlightTablet_v1_1
 ''' <summary>One test a job of ../shared/JOBS.md that runs without a dialog.</summary>
 Public Class JobTests
 
-    Private Shared ReadOnly Page1251 As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
-
     <Fact>
     Public Sub Start_FirstStartInstallsThenLaterStartReadsSettings()
         Using t As New Tablet()
@@ -16,7 +14,7 @@ Public Class JobTests
             Assert.Contains("kb_checklists=l1011_check", cfg)
             Assert.Contains("kb_reference=l1011_ref", cfg)
             Assert.True(File.Exists(t.Aircraft & "/l1011_ref.htm"))
-            Assert.Contains("Hello!", File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251))
+            Assert.Contains("Hello!", File.ReadAllText(t.Aircraft & "/l1011_check.htm", System.Text.Encoding.GetEncoding(1251)))
 
             t.Control("TextBox_Total_load").Text = "12000"
             t.Form.обновление_файла_конфига()
@@ -40,10 +38,7 @@ Public Class JobTests
     Public Sub FlightPlan_QualifyingPlanGetsBriefingCivaFilesAndAnApproachPerRunway()
         Using t As New Tablet()
             t.Start()
-            t.Field("PLN") = t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
-            t.Form.Создаем_Html()
-
-            Dim page As String = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            Dim page As String = t.Brief(t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI))
             Assert.Contains("<td><b>OKLUN</b></td>", page)
             Assert.Contains("<td><b>603 (326nm)</b></td>", page)
             Assert.Contains("(<b>PL</b>) 335 kHz.", page)
@@ -61,9 +56,7 @@ Public Class JobTests
     Public Sub FlightPlan_PlanThatDoesNotQualifyGetsTheReasonAndNoApproach()
         Using t As New Tablet()
             t.Start()
-            t.Field("PLN") = t.Plan("low.PLN", 25000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
-            t.Form.Создаем_Html()
-            Dim page As String = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            Dim page As String = t.Brief(t.Plan("low.PLN", 25000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI))
             Assert.Contains("Flight level below 30,000 feet.", page)
             Assert.DoesNotContain("Number of WPs", page)
             Assert.Equal({"MAIN_PLAN.AWC"}, Directory.GetFiles(t.Sim & "Civa/ADEU").Select(AddressOf Path.GetFileName))
@@ -73,9 +66,7 @@ Public Class JobTests
                 points.Add("P" & i & "|N" & (55 + i \ 2) & "° " & (i Mod 2) * 30 & "' 0.00""|E" & (37 - i) & "° 0' 0.00""")
             Next
             points.Add(Tablet.ULLI)
-            t.Field("PLN") = t.Plan("long.PLN", 33000, points.ToArray())
-            t.Form.Создаем_Html()
-            page = File.ReadAllText(t.Aircraft & "/l1011_check.htm", Page1251)
+            page = t.Brief(t.Plan("long.PLN", 33000, points.ToArray()))
             Assert.Contains("Number of WPs more than 9.", page)
             Assert.DoesNotContain("Flight level below", page)
             Assert.Equal({"MAIN_PLAN.AWC"}, Directory.GetFiles(t.Sim & "Civa/ADEU").Select(AddressOf Path.GetFileName))
@@ -86,8 +77,7 @@ Public Class JobTests
     Public Sub ReturnFlight_ReversesThePlanFromGate1AtTheGivenLevel()
         Using t As New Tablet()
             t.Start()
-            t.Field("PLN") = t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI)
-            t.Form.Создаем_Html()
+            t.Brief(t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, Tablet.UUEE, Tablet.TEPVI, Tablet.OKLUN, Tablet.ULLI))
             t.Form.Создаем_обратный_план(35000)
 
             Dim back As String = t.Root & "/plans/IFR Pulkovo to Sheremetyevo.PLN"

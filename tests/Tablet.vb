@@ -73,6 +73,13 @@ Public Class Tablet
         Return Root & "/plans/" & name
     End Function
 
+    ''' <summary>Opens the plan as the Flight Plan button does once its dialog is closed; returns the briefing page.</summary>
+    Public Function Brief(planPath As String) As String
+        Field("PLN") = planPath
+        Form.Создаем_Html()
+        Return File.ReadAllText(Aircraft & "/l1011_check.htm", System.Text.Encoding.GetEncoding(1251))
+    End Function
+
     Public Const UUEE As String = "UUEE|N55° 58' 21.36""|E37° 24' 52.56"""
     Public Const TEPVI As String = "TEPVI|N57° 12' 0.00""|E34° 54' 0.00"""
     Public Const OKLUN As String = "OKLUN|N58° 48' 0.00""|E31° 42' 0.00"""
