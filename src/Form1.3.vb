@@ -192,6 +192,7 @@ Partial Public Class Form1
                 If строка.StartsWith("AP;" & DepartureID) = True Then
                     Dim arage As String() = строка.Split(";")
                     DepartureAP = arage(2) ' название аэропорта вылета
+                    считываем_полосы = False
                     строка = поток.ReadLine
                 End If
                 If строка.StartsWith("AP;" & DestinationID) = True Then
@@ -201,8 +202,8 @@ Partial Public Class Form1
                     строка = поток.ReadLine
                 End If
                 ' Runway lines are read only while they directly follow the destination AP line;
-                ' the first line not starting with "RW;" ends the block. количество_полос is not
-                ' reset here, so a second call appends.
+                ' the departure AP line or the first line not starting with "RW;" ends the block.
+                ' количество_полос is not reset here, so a second call appends.
                 If считываем_полосы = True Then
                     If строка.StartsWith("RW;") = True Then
                         Dim arage() As String = строка.Split(";")

@@ -57,6 +57,13 @@ Public Class RuleTests
             Assert.Equal(110.3, CType(Tablet.GetGlobal("частота_ИЛС_полосы"), Double())(1), 3)
             Assert.Equal(59.5, CType(Tablet.GetGlobal("Широта_торца_полосы"), Double())(1), 3)
             Assert.Equal(3000, CType(Tablet.GetGlobal("длина_полосы"), Integer())(1))
+            ' The departure's record right after the destination's runways ends their block too.
+            File.WriteAllLines(nav, {"AP;BBBB;ARRIVAL FIELD;2;2;0", "RW;18;59.5;30.25;0;11030;180;0;9843",
+                                     "AP;AAAA;DEPARTURE FIELD;1;1;0", "RW;09;1.0;1.0;0;0;90;0;9843"})
+            Tablet.SetGlobal("количество_полос", 1)
+            t.Form.Читаем_ARPT_RWY()
+            Assert.Equal(2, Tablet.GetGlobal("количество_полос"))
+            Assert.Equal("18", CType(Tablet.GetGlobal("номер_полосы"), String())(1))
         End Using
     End Sub
 
