@@ -251,8 +251,8 @@ Partial Public Class Form1
     End Sub
 
     Sub Создаем_обратный_план(ByVal Эшелон As Integer)
-        ' Slots 0 to 50 hold at most 51 waypoints; the closing tag is not stored and is written
-        ' back after each one.
+        ' Slots 0 to 50 grow as a longer plan needs them; the closing tag is not stored and is
+        ' written back after each waypoint.
         Dim Точки_пути(50) As String
         Dim Номер_точки_пути As Integer
         Номер_точки_пути = 0
@@ -270,6 +270,7 @@ Partial Public Class Form1
             End If
             If InStr(pathPoint, "</ATCWaypoint>") Then
                 Номер_точки_пути = Номер_точки_пути + 1
+                If Номер_точки_пути > UBound(Точки_пути) Then ReDim Preserve Точки_пути(Номер_точки_пути)
             Else
                 Точки_пути(Номер_точки_пути) = Точки_пути(Номер_точки_пути) & vbNewLine & pathPoint
             End If
@@ -461,6 +462,7 @@ Partial Public Class Form1
             End If
 
             Номер_строки = Номер_строки + 1
+            If Номер_строки > UBound(xml) Then ReDim Preserve xml(Номер_строки)
         End While
         stream.Close()
 
@@ -526,6 +528,7 @@ Partial Public Class Form1
                     Новая_строка_с_эшелоном(Номер_строки_с_эшелоном) = "        <CruisingAlt>" & Эшелон_обратного_полета & "</CruisingAlt>"
                 End If
                 Номер_строки_с_эшелоном = Номер_строки_с_эшелоном + 1
+                If Номер_строки_с_эшелоном > UBound(Новая_строка_с_эшелоном) Then ReDim Preserve Новая_строка_с_эшелоном(Номер_строки_с_эшелоном)
             End While
             reader.Close()
 
@@ -579,6 +582,7 @@ Partial Public Class Form1
                     Новая_строка_IFR(Номер_строки_IFR) = "        <FPType>IFR</FPType>"
                 End If
                 Номер_строки_IFR = Номер_строки_IFR + 1
+                If Номер_строки_IFR > UBound(Новая_строка_IFR) Then ReDim Preserve Новая_строка_IFR(Номер_строки_IFR)
             End While
             reader.Close()
 
@@ -587,10 +591,10 @@ Partial Public Class Form1
 
             Dim Новый_файл_IFR As String
             Новый_файл_IFR = PLN
-            ' Replace acts on the whole path, folders included. The old file is deleted before
-            ' writing, which works because its lines are already held in memory.
+            ' Replace acts on the file name only, so the plan stays in its folder. The old file is
+            ' deleted before writing, which works because its lines are already held in memory.
             If InStr(Новый_файл_IFR, "VFR") Then
-                Новый_файл_IFR = PLN.Replace("VFR", "IFR")
+                Новый_файл_IFR = Path.GetDirectoryName(PLN) & "\" & Path.GetFileName(PLN).Replace("VFR", "IFR")
                 File.Delete(PLN)
             End If
 

@@ -130,6 +130,7 @@ Partial Public Class Form1
                 If InStr(листаем_файл_План_полета, "<ATCWaypointType>") <> 0 Then ATCWaypointType(wp) = xml_значение(листаем_файл_План_полета, "ATCWaypointType")
                 If InStr(листаем_файл_План_полета, "<WorldPosition>") <> 0 Then WaypointPos(wp) = xml_значение(листаем_файл_План_полета, "WorldPosition") 'широта, долгота, высота
                 If InStr(листаем_файл_План_полета, "<ICAOIdent>") <> 0 Then Waypoint(wp) = xml_значение(листаем_файл_План_полета, "ICAOIdent") : wp += 1
+                If wp > UBound(Waypoint) Then ReDim Preserve ATCWaypointType(wp), WaypointPos(wp), Waypoint(wp), Waypoint_широта(wp), Waypoint_долгота(wp)
             Loop
             поток.Close()
         End If

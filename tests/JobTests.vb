@@ -89,6 +89,18 @@ Public Class JobTests
             Assert.Contains("<CruisingAlt>35000</CruisingAlt>", lines)
             Assert.Equal({"<ICAOIdent>ULLI</ICAOIdent>", "<ICAOIdent>OKLUN</ICAOIdent>", "<ICAOIdent>TEPVI</ICAOIdent>", "<ICAOIdent>UUEE</ICAOIdent>"},
                          lines.Where(Function(l) l.StartsWith("<ICAOIdent>")))
+
+            ' A long route of 52 waypoints is read and reversed whole.
+            Dim points As New List(Of String) From {Tablet.UUEE}
+            For i As Integer = 1 To 50
+                points.Add("P" & i & "|N" & (56 + i \ 20) & "° " & i Mod 20 * 3 & "' 0.00""|E" & (37 - i \ 8) & "° 0' 0.00""")
+            Next
+            points.Add(Tablet.ULLI)
+            t.Brief(t.Plan("IFR Sheremetyevo to Pulkovo.PLN", 33000, points.ToArray()))
+            t.Form.Создаем_обратный_план(35000)
+            lines = File.ReadAllLines(back).Select(Function(l) l.Trim()).Where(Function(l) l.StartsWith("<ICAOIdent>")).ToArray()
+            Assert.Equal(52, lines.Length)
+            Assert.Equal({"<ICAOIdent>ULLI</ICAOIdent>", "<ICAOIdent>P50</ICAOIdent>"}, lines.Take(2))
         End Using
     End Sub
 
