@@ -651,7 +651,7 @@ Partial Public Class Form1
 
         Градусы_широта(0) = Градусы_широта(0).Remove(0, 1)      ' убираем знак S и W - при переводе в Decimal знак (-) значения не влияет (т.е. и так положит.)
 
-        Секунды_широта(0) = Секунды_широта(0).Replace(".", ",")
+        Секунды_широта(0) = Секунды_широта(0).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
         Dim Широта As Double
         Широта = CDec(Градусы_широта(0)) _
                + CDec(Минуты_широта(0)) / 60 _

@@ -91,9 +91,11 @@ Partial Public Class Form1
         Dim Курс_на_точку2 As Double = (радианы_в_градусы(Math.Atan2(y1, x1)) + 180)
         If Курс_на_точку2 < 0 Then Курс_на_точку2 = Курс_на_точку2 + 360
 
-        ' Averages the initial bearing at point 1 and the final bearing at point 2, then rounds to
-        ' Integer: 80 and 100 give 90.
-        Dim итоговый_результат As Integer = (Курс_на_точку_оригинал + Курс_на_точку2) / 2
+        ' Averages the initial bearing at point 1 and the final bearing at point 2 across north, then
+        ' rounds to Integer: 80 and 100 give 90, 350 and 10 give 0.
+        If Курс_на_точку2 - Курс_на_точку_оригинал > 180 Then Курс_на_точку2 -= 360
+        If Курс_на_точку_оригинал - Курс_на_точку2 > 180 Then Курс_на_точку2 += 360
+        Dim итоговый_результат As Integer = ((Курс_на_точку_оригинал + Курс_на_точку2) / 2 + 360) Mod 360
         Return итоговый_результат
     End Function
     ''' <summary>
@@ -163,11 +165,11 @@ Partial Public Class Form1
                 If InStr(строка, "APT_ID=[" & DestinationID & "]") <> 0 Then
                     Dim arage As String() = строка.Split("]")
                     ' Fields are cut by fixed prefix lengths after splitting on "]", so the column
-                    ' order and prefix widths must match the file exactly. The dot becomes a comma
-                    ' for a culture with a decimal comma. Slot 0 takes field 1 and slot 1 takes
+                    ' order and prefix widths must match the file exactly. The dot becomes the
+                    ' current culture's decimal separator. Slot 0 takes field 1 and slot 1 takes
                     ' field 0.
-                    NDB(Количество_NDB, 0) = arage(1).Remove(0, 6).Replace(".", ",")
-                    NDB(Количество_NDB, 1) = arage(0).Remove(0, 5).Replace(".", ",")
+                    NDB(Количество_NDB, 0) = arage(1).Remove(0, 6).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    NDB(Количество_NDB, 1) = arage(0).Remove(0, 5).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
                     NDB(Количество_NDB, 2) = arage(2).Remove(0, 10)
                     NDB(Количество_NDB, 3) = arage(3).Remove(0, 7)
                     NDB(Количество_NDB, 4) = arage(6).Remove(0, 7) / 1000
@@ -209,8 +211,8 @@ Partial Public Class Form1
                     If строка.StartsWith("RW;") = True Then
                         Dim arage() As String = строка.Split(";")
                         номер_полосы(количество_полос) = arage(1) 'номер полосы
-                        Широта_торца_полосы(количество_полос) = arage(2).Replace(".", ",") 'широта торца полосы
-                        Долгота_торца_полосы(количество_полос) = arage(3).Replace(".", ",") 'долгота торца полосы
+                        Широта_торца_полосы(количество_полос) = arage(2).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'широта торца полосы
+                        Долгота_торца_полосы(количество_полос) = arage(3).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'долгота торца полосы
                         частота_ИЛС_полосы(количество_полос) = arage(5) / 100 'частота ИЛС полосы если есть
                         курс_полосы(количество_полос) = arage(6) 'курс
                         длина_полосы(количество_полос) = arage(8) * 0.3048 'длина полосы

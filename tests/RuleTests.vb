@@ -15,6 +15,28 @@ Public Class RuleTests
     End Sub
 
     <Fact>
+    Public Sub Coordinates_AreReadAlikeUnderACultureWithADecimalPoint()
+        Using t As New Tablet()
+            Dim f As Form1 = t.Start(show:=False)
+            Dim culture As Globalization.CultureInfo = Threading.Thread.CurrentThread.CurrentCulture
+            Threading.Thread.CurrentThread.CurrentCulture = New Globalization.CultureInfo("en-US")
+            Try
+                Assert.Equal(59.8003, f.град_мин_сек_в_дес_дробь("N59° 48' 1.08"""), 4)
+                Dim nav As String = t.Root & "/ARPT_RWY.dat"
+                File.WriteAllLines(nav, {"AP;BBBB;ARRIVAL FIELD;2;2;0", "RW;18;59.5;30.25;0;11030;180;0;9843"})
+                t.Field("файл_NAV_DATA") = nav
+                Tablet.SetGlobal("DepartureID", "AAAA")
+                Tablet.SetGlobal("DestinationID", "BBBB")
+                Tablet.SetGlobal("количество_полос", 1)
+                f.Читаем_ARPT_RWY()
+                Assert.Equal(30.25, CType(Tablet.GetGlobal("Долгота_торца_полосы"), Double())(1), 3)
+            Finally
+                Threading.Thread.CurrentThread.CurrentCulture = culture
+            End Try
+        End Using
+    End Sub
+
+    <Fact>
     Public Sub Coordinates_CivaFormatHasHemisphereDegreesAndTenthsOfMinutes()
         Using t As New Tablet()
             Dim f As Form1 = t.Start(show:=False)
@@ -34,6 +56,8 @@ Public Class RuleTests
             Assert.Equal(599, f.Дистанция(uuee(1), uuee(2), ulli(1), ulli(2)))
             Assert.Equal(315, f.Курс_на_точку(uuee(1), uuee(2), ulli(1), ulli(2)))
             Assert.Equal(599, f.Дистанция2(55.9726, 37.4146, 59.8003, 30.2625))
+            ' Due north the bearings at both ends are 0 and 360.
+            Assert.Equal(0, f.Курс_на_точку("N55° 0' 0.00""", "E37° 0' 0.00""", "N60° 0' 0.00""", "E37° 0' 0.00"""))
         End Using
     End Sub
 
