@@ -256,13 +256,12 @@ Partial Public Class Form1
             ' degrees gives 160. If every waypoint sits at the origin, both spans are 0 and this
             ' Decimal division throws.
             StartX1 = CType((400 / L), Integer) 'вычисляем коэффициент умножения
-            If град_мин_сек_в_дес_дробь(Waypoint_долгота(wp - 1)) < град_мин_сек_в_дес_дробь(Waypoint_долгота(0)) Then StartY1 = 450
+            StartY1 = 50 + Math.Abs(самая_маленькая_широта) * StartX1
             StartOffsetY = самая_большая_долгота * StartX1 + 40
         Else
             StartX1 = CType((400 / K), Integer) 'вычисляем коэффициент умножения
             StartY1 = 100 + Math.Abs(самая_маленькая_широта) * StartX1
-            StartOffsetY = K * StartX1 + 40
-            If град_мин_сек_в_дес_дробь(Waypoint_широта(wp - 1)) < град_мин_сек_в_дес_дробь(Waypoint_широта(0)) Then StartOffsetY = 40
+            StartOffsetY = самая_большая_долгота * StartX1 + 40
         End If
         ' The height is the north-south span in pixels plus a 40 px margin at top and bottom; the
         ' width is fixed at 512.
@@ -300,6 +299,9 @@ Partial Public Class Form1
         Next
         ' Overwrites 0.png on every call.
         Bmp.Save(Appfolder & "\" & "0.png")
+        Pen_Blue.Dispose()
+        g.Dispose()
+        Bmp.Dispose()
     End Sub
     Public Sub Создание_картинки_полосы_на_компасе()
         Dim ProgressBmp As New Bitmap(218, 218)
@@ -329,6 +331,11 @@ Partial Public Class Form1
         g.TranslateTransform(-11, -11)
         g.DrawImage(center, 0, 0)
         ProgressBmp.Save(Appfolder & "\" & "Runways" & Номер & ".png")
+        g.Dispose()
+        Compas.Dispose()
+        Runway.Dispose()
+        center.Dispose()
+        ProgressBmp.Dispose()
     End Sub
 #End Region
 

@@ -96,6 +96,7 @@ Partial Public Class Form1
         If dX_2и1 >= Xmax Then Xmax = dX_2и1
         If dX_1и1 >= Xmax Then Xmax = dX_1и1
         If dX_6и1 >= Xmax Then Xmax = dX_6и1
+        If dX_TOD >= Xmax Then Xmax = dX_TOD
         If Расстояние_больше = True Then
             If dX_6и2 >= Xmax Then Xmax = dX_6и2
         End If
@@ -105,6 +106,7 @@ Partial Public Class Form1
         If dY_2и1 >= ymax Then ymax = dY_2и1
         If dY_1и1 >= ymax Then ymax = dY_1и1
         If dY_6и1 >= ymax Then ymax = dY_6и1
+        If dY_TOD >= ymax Then ymax = dY_TOD
 
         If Расстояние_больше = True Then
             If dY_6и2 >= ymax Then ymax = dY_6и2
@@ -291,6 +293,10 @@ Partial Public Class Form1
 
         ' The file name depends only on the runway number, so each runway gets its own picture.
         bm.Save(Appfolder & "\" & порядковый_номер_полосы & ".png")
+        PencilBlue.Dispose()
+        PencilPurple.Dispose()
+        grr.Dispose()
+        bm.Dispose()
     End Sub
 
 
@@ -313,6 +319,8 @@ Partial Public Class Form1
         Гр.FillRectangle(BGrad, X, Y, Ширина_таблички, 15)
         Гр.DrawRectangle(Pens.Brown, X, Y, Ширина_таблички, 15)
         Гр.DrawString(Номер & "." & Название, font, Brushes.Black, X + 2, Y)
+        font.Dispose()
+        BGrad.Dispose()
     End Sub
 
     ''' <summary>
@@ -334,6 +342,8 @@ Partial Public Class Form1
         Гр.FillRectangle(BGrad, X, Y, Ширина_таблички, 15)
         Гр.DrawRectangle(Pens.Brown, X, Y, Ширина_таблички, 15)
         Гр.DrawString(Название, font, Brushes.Black, X + 2, Y)
+        font.Dispose()
+        BGrad.Dispose()
     End Sub
 
 End Class

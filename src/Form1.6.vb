@@ -268,7 +268,8 @@ Partial Public Class Form1
 
                 If i2 < 180 Then
                     Эшелон_слишком_мал = True
-                    objWriter.WriteLine("<br>Way point <font color = red><b>" & """" & Waypoint(wp - 3) & """" & "</b></font> is too close to the destination airport. For approaches to be calculated, this point must be removed.")
+                    ' With only two points there is no wp - 3, and the departure is the point too close.
+                    objWriter.WriteLine("<br>Way point <font color = red><b>" & """" & Waypoint(Math.Max(wp - 3, 0)) & """" & "</b></font> is too close to the destination airport. For approaches to be calculated, this point must be removed.")
                 End If
 
 

@@ -70,6 +70,31 @@ Public Class JobTests
             Assert.Contains("Number of WPs more than 9.", page)
             Assert.DoesNotContain("Flight level below", page)
             Assert.Equal({"MAIN_PLAN.AWC"}, Directory.GetFiles(t.Sim & "Civa/ADEU").Select(AddressOf Path.GetFileName))
+
+            ' A direct plan of 89 km: the departure itself is named as too close.
+            page = t.Brief(t.Plan("short.PLN", 33000, "ULLO|N59° 0' 0.00""|E30° 15' 0.00""", Tablet.ULLI))
+            Assert.Contains("<b>""ULLO""</b></font> is too close", page)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub FlightPlan_RouteMapAndApproachChartsKeepEveryPointInsideTheirMargins()
+        Using t As New Tablet()
+            t.Start()
+            ' South of the departure first, then north: the map keeps its top and bottom margins.
+            t.Brief(t.Plan("south first.PLN", 33000, Tablet.UUEE, "SOUTH|N55° 30' 0.00""|E37° 0' 0.00""", Tablet.ULLI))
+            Dim map As String = t.App & "\0.png"
+            Assert.False(Tablet.Drawn(map, New Rectangle(1, 1, 510, 14)))
+            Assert.False(Tablet.Drawn(map, New Rectangle(1, -31, 510, 30)))
+            ' Wider east-west, west of the departure first, then east: the left margin stays.
+            t.Brief(t.Plan("west first.PLN", 33000, Tablet.ULLI, "WEST|N59° 54' 0.00""|E29° 0' 0.00""", Tablet.UUEE))
+            Assert.False(Tablet.Drawn(map, New Rectangle(1, 1, 9, -2)))
+
+            ' Into Vnukovo from the north-north-east at 38000 ft, the top of descent lies north of every other point.
+            t.Brief(t.Plan("to Vnukovo.PLN", 38000, "DEPT|N57° 10' 39.18""|E37° 59' 30.99""", "WPTA|N56° 27' 48.56""|E37° 39' 19.06""", "UUWW|N55° 35' 29.40""|E37° 15' 41.40"""))
+            For runway As Integer = 1 To 4
+                Assert.False(Tablet.Drawn(t.App & "\" & runway & ".png", New Rectangle(1, 1, 510, 14)))
+            Next
         End Using
     End Sub
 

@@ -80,6 +80,23 @@ Public Class Tablet
         Return File.ReadAllText(Aircraft & "/l1011_check.htm", System.Text.Encoding.GetEncoding(1251))
     End Function
 
+    ''' <summary>
+    ''' Whether anything is drawn in an area of a picture that the program saved (under a name with a backslash);
+    ''' a negative top counts from the bottom of the picture, a negative height up to that many rows above it.
+    ''' </summary>
+    Public Shared Function Drawn(picture As String, area As Rectangle) As Boolean
+        Using bitmap As New Bitmap(picture)
+            If area.Y < 0 Then area.Y += bitmap.Height
+            If area.Height < 0 Then area.Height += bitmap.Height - area.Y
+            For y As Integer = area.Top To area.Bottom - 1
+                For x As Integer = area.Left To area.Right - 1
+                    If bitmap.GetPixel(x, y).A <> 0 Then Return True
+                Next
+            Next
+        End Using
+        Return False
+    End Function
+
     Public Const UUEE As String = "UUEE|N55° 58' 21.36""|E37° 24' 52.56"""
     Public Const TEPVI As String = "TEPVI|N57° 12' 0.00""|E34° 54' 0.00"""
     Public Const OKLUN As String = "OKLUN|N58° 48' 0.00""|E31° 42' 0.00"""
