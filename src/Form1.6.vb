@@ -468,8 +468,8 @@ Partial Public Class Form1
 
     Private Sub LinkLabel2_LinkClicked(sender As Object, e As LinkLabelLinkClickedEventArgs) Handles LinkLabel2.LinkClicked
         If IO.File.Exists(LoadManager_path) = True Then
-            ' AppWinStyle.Hide starts the program with a hidden window.
-            Shell(LoadManager_path, AppWinStyle.Hide)
+            ' AppWinStyle.NormalFocus starts the program with its window shown and focused.
+            Shell(LoadManager_path, AppWinStyle.NormalFocus)
         Else
             MsgBox("Path to  «ACE707.exe» not found. Specify the path manually in the Settings.")
         End If

@@ -296,11 +296,10 @@ Partial Public Class Form1
 
     ''' <summary>
     ''' All three boxes share this handler, but it always reads the fuel box, so any of them losing
-    ''' focus saves the config. Empty or non-numeric text fails the implicit Integer conversion with
-    ''' an exception.
+    ''' focus saves the config. Val reads empty or non-numeric text as 0.
     ''' </summary>
     Private Sub TextBox_топливо_LostFocus(ByVal sender As Object, ByVal e As System.EventArgs) Handles TextBox_топливо.LostFocus, TextBox_Total_load.LostFocus, TextBox_взлетный_вес.LostFocus
-        Расч_кол_топлива = TextBox_топливо.Text
+        Расч_кол_топлива = Val(TextBox_топливо.Text)
         обновление_файла_конфига()
     End Sub
 
@@ -330,8 +329,8 @@ Partial Public Class Form1
 
     Private Sub Кнопка_запуск_Load_manager(ByVal sender As System.Object, ByVal e As System.EventArgs)
         If File.Exists(LoadManager_path) = True Then
-            ' Shell without waiting returns at once, and the load manager window starts hidden.
-            Shell(LoadManager_path, AppWinStyle.Hide)
+            ' Shell without waiting returns at once, and the load manager window starts shown.
+            Shell(LoadManager_path, AppWinStyle.NormalFocus)
         Else
             MsgBox("По заданному пути «LoadManager Tu154» не найден. Укажите путь вручную во вкладке «Настройки».")
         End If

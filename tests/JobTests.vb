@@ -31,6 +31,10 @@ Public Class JobTests
             t.Control("TextBox_Total_load").Text = "20000"
             t.Control("TextBox_топливо").Text = "30000"
             Assert.Equal("291720", t.Control("TextBox_взлетный_вес").Text)
+            ' A cleared fuel box is saved as 0 when it loses focus.
+            t.Control("TextBox_топливо").Text = ""
+            GetType(Control).GetMethod("OnLostFocus", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(t.Control("TextBox_топливо"), {EventArgs.Empty})
+            Assert.Equal(0, t.Field("Расч_кол_топлива"))
         End Using
     End Sub
 
