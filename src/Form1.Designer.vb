@@ -1,4 +1,4 @@
-Partial Public Class Form1
+Partial Class Form1
     Inherits System.Windows.Forms.Form
 
     'Этот участок кода был создан при помощи Visual Designer и его менять не нужно.
