@@ -222,8 +222,8 @@ Partial Public Class Form1
 
         ' Starting label number for the TOD point. It starts one lower when the extra point at wp
         ' - 3 is also drawn.
-        Cтартовый_Порядковый_номер_ППМ = Порядковый_номер_ППМ - 1
-        If Расстояние_больше = True Then Cтартовый_Порядковый_номер_ППМ = Порядковый_номер_ППМ - 2
+        Стартовый_Порядковый_номер_ППМ = Порядковый_номер_ППМ - 1
+        If Расстояние_больше = True Then Стартовый_Порядковый_номер_ППМ = Порядковый_номер_ППМ - 2
 
         ' Each marker is an 8 pixel red disc centred on the point, with a dark red outline and a 3
         ' pixel white dot toward its upper left.
@@ -240,56 +240,56 @@ Partial Public Class Form1
         grr.DrawEllipse(Pens.DarkRed, dX_TOD - 4, dY_TOD - 4, 8, 8)
         grr.FillEllipse(Brushes.White, dX_TOD - 3, dY_TOD - 3, 3, 3)
 
-        Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ & ".TOD", dX_TOD, dY_TOD)
-        Cтартовый_Порядковый_номер_ППМ += 1
+        Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ & ".TOD", dX_TOD, dY_TOD)
+        Стартовый_Порядковый_номер_ППМ += 1
         ' Each label number wraps from 10 back to 1, so point numbers stay a single digit. The
         ' same step follows every numbered marker below.
-        If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+        If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
         If Расстояние_больше = True Then
             grr.FillEllipse(Brushes.Red, dX_6и2 - 4, dY_6и2 - 4, 8, 8)
             grr.DrawEllipse(Pens.DarkRed, dX_6и2 - 4, dY_6и2 - 4, 8, 8)
             grr.FillEllipse(Brushes.White, dX_6и2 - 3, dY_6и2 - 3, 3, 3)
             Табличка_Подпись_точки(grr, Порядковый_номер_ППМ - 3 & "." & Waypoint(wp - 3), dX_6и2, dY_6и2)
-            Cтартовый_Порядковый_номер_ППМ += 1
-            If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+            Стартовый_Порядковый_номер_ППМ += 1
+            If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
         End If
         grr.FillEllipse(Brushes.Red, dX_1и1 - 4, dY_1и1 - 4, 8, 8)
         grr.DrawEllipse(Pens.DarkRed, dX_1и1 - 4, dY_1и1 - 4, 8, 8)
         grr.FillEllipse(Brushes.White, dX_1и1 - 3, dY_1и1 - 3, 3, 3)
-        Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ, dX_1и1, dY_1и1)
-        Cтартовый_Порядковый_номер_ППМ += 1
-        If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+        Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ, dX_1и1, dY_1и1)
+        Стартовый_Порядковый_номер_ППМ += 1
+        If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
         If Второй_нужен = True Then
             grr.FillEllipse(Brushes.Red, dX_2и1 - 4, dY_2и1 - 4, 8, 8)
             grr.DrawEllipse(Pens.DarkRed, dX_2и1 - 4, dY_2и1 - 4, 8, 8)
             grr.FillEllipse(Brushes.White, dX_2и1 - 3, dY_2и1 - 3, 3, 3)
-            Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ, dX_2и1, dY_2и1)
-            Cтартовый_Порядковый_номер_ППМ += 1
-            If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+            Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ, dX_2и1, dY_2и1)
+            Стартовый_Порядковый_номер_ППМ += 1
+            If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
         End If
         If Третий_нужен = True Then
             grr.FillEllipse(Brushes.Red, dX_3и1 - 4, dY_3и1 - 4, 8, 8)
             grr.DrawEllipse(Pens.DarkRed, dX_3и1 - 4, dY_3и1 - 4, 8, 8)
             grr.FillEllipse(Brushes.White, dX_3и1 - 3, dY_3и1 - 3, 3, 3)
 
-            Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ, dX_3и1, dY_3и1)
-            Cтартовый_Порядковый_номер_ППМ += 1
-            If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+            Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ, dX_3и1, dY_3и1)
+            Стартовый_Порядковый_номер_ППМ += 1
+            If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
         End If
 
         grr.FillEllipse(Brushes.Red, dX_4и1 - 4, dY_4и1 - 4, 8, 8)
         grr.DrawEllipse(Pens.DarkRed, dX_4и1 - 4, dY_4и1 - 4, 8, 8)
         grr.FillEllipse(Brushes.White, dX_4и1 - 3, dY_4и1 - 3, 3, 3)
 
-        Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ, dX_4и1, dY_4и1)
-        Cтартовый_Порядковый_номер_ППМ += 1
-        If Cтартовый_Порядковый_номер_ППМ = 10 Then Cтартовый_Порядковый_номер_ППМ = 1
+        Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ, dX_4и1, dY_4и1)
+        Стартовый_Порядковый_номер_ППМ += 1
+        If Стартовый_Порядковый_номер_ППМ = 10 Then Стартовый_Порядковый_номер_ППМ = 1
 
         grr.FillEllipse(Brushes.Red, X16 - 4, Y16 - 4, 8, 8)
         grr.DrawEllipse(Pens.DarkRed, X16 - 4, Y16 - 4, 8, 8)
         grr.FillEllipse(Brushes.White, X16 - 3, Y16 - 3, 3, 3)
 
-        Табличка_Подпись_точки(grr, Cтартовый_Порядковый_номер_ППМ & "." & Waypoint(wp - 1), X16, Y16)
+        Табличка_Подпись_точки(grr, Стартовый_Порядковый_номер_ППМ & "." & Waypoint(wp - 1), X16, Y16)
 
         ' The file name depends only on the runway number, so each runway gets its own picture.
         bm.Save(Appfolder & "\" & порядковый_номер_полосы & ".png")

@@ -167,14 +167,14 @@ Partial Public Class Form1
         'Проверяем наличие уже существующего файла в исходной папке (где файл открытого плана)
         If File.Exists(Путь_к_новому_плану_обратного_полета & "\" & новый_файл_без_расширения) Then
 
-            Dim MsgBox_обратный_полет_ecть As MsgBoxResult
-            MsgBox_обратный_полет_ecть = MsgBox("План """ & новый_файл_без_расширения.Replace(".PLN", "") & """ уже существует." & vbNewLine & vbNewLine & "Нажмите ""Да"", чтобы загрузить существующий план " &
+            Dim MsgBox_обратный_полет_есть As MsgBoxResult
+            MsgBox_обратный_полет_есть = MsgBox("План """ & новый_файл_без_расширения.Replace(".PLN", "") & """ уже существует." & vbNewLine & vbNewLine & "Нажмите ""Да"", чтобы загрузить существующий план " &
                             "или ""Нет"", чтобы создать новый обратный план на основе открытого плана.", _
                              MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Information, "Внимание!")
 
             ' Yes loads the existing plan and Cancel keeps the open one. Both skip plan creation
             ' and the GATE 1 notice.
-            If MsgBox_обратный_полет_ecть = vbYes Then
+            If MsgBox_обратный_полет_есть = vbYes Then
                 'Загружаем существующий план
 
                 PLN = Путь_к_новому_плану_обратного_полета & "\" & новый_файл_без_расширения
@@ -183,7 +183,7 @@ Partial Public Class Form1
                 Создаем_Html()
                 GoTo Обновление_конфига
 
-            ElseIf MsgBox_обратный_полет_ecть = vbNo Then
+            ElseIf MsgBox_обратный_полет_есть = vbNo Then
                 'Продолжаем, чтобы создать обратный план (идем в следующий IF)
 
             Else

@@ -30,7 +30,7 @@ Partial Public Class Form1
         Dim D As Double = R * C / 1000 'Расстояние в километрах
         Дистанция2 = D
     End Function
-    Public Function широтa2(ByVal широта1 As Double, ByVal Курс As Double, ByVal Дистанция_км As Double) As Double
+    Public Function широта_по_курсу(ByVal широта1 As Double, ByVal Курс As Double, ByVal Дистанция_км As Double) As Double
         Dim R As Double = 6371000 'радиус земли в метрах
         Dim Дистанция As Double = Дистанция_км * 1000
         Dim a As Double = градусы_в_радианы(широта1)
@@ -38,10 +38,9 @@ Partial Public Class Form1
         ' Destination latitude from start, bearing and distance: from 0 degrees with bearing 0,
         ' 111.19 km / 6371 km = 0.01745 rad, about 1 degree.
         Dim широта2 As Double = Math.Asin(Math.Sin(a) * Math.Cos(Дистанция / R) + Math.Cos(a) * Math.Sin(Дистанция / R) * Math.Cos(Курс))
-        Dim широта________ As Double = радианы_в_градусы(широта2)
-        широтa2 = широта________
+        широта_по_курсу = радианы_в_градусы(широта2)
     End Function
-    Public Function долготa2(ByVal долгота1 As Double, ByVal широта1 As Double, ByVal широта2 As Double, ByVal Курс As Double, ByVal Дистанция_км As Double) As Double
+    Public Function долгота_по_курсу(ByVal долгота1 As Double, ByVal широта1 As Double, ByVal широта2 As Double, ByVal Курс As Double, ByVal Дистанция_км As Double) As Double
         Dim R As Double = 6371000 'радиус земли в метрах
         Dim Дистанция As Double = Дистанция_км * 1000 'расстояние в метрах
         Dim a As Double = градусы_в_радианы(широта1)
@@ -50,8 +49,7 @@ Partial Public Class Form1
         Курс = градусы_в_радианы(Курс)
         Dim долгота2 As Double
         долгота2 = c + Math.Atan2(Math.Sin(Курс) * Math.Sin(Дистанция / R) * Math.Cos(a), Math.Cos(Дистанция / R) - Math.Sin(a) * Math.Sin(b))
-        Dim долгота________ As Double = радианы_в_градусы(долгота2)
-        долготa2 = долгота________
+        долгота_по_курсу = радианы_в_градусы(долгота2)
     End Function
     Public Function Курс_на_точку2(ByVal широта1 As String, ByVal долгота1 As String, ByVal широта2 As String, ByVal долгота2 As String) As Integer
         Dim X As Double

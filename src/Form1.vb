@@ -42,7 +42,7 @@ Partial Public Class Form1
     Dim wp As Integer = 0
     Dim порядковый_номер_полосы As Integer = 0
     Dim Порядковый_номер_ППМ As Integer = 1
-    Dim Cтартовый_Порядковый_номер_ППМ As Integer = 1
+    Dim Стартовый_Порядковый_номер_ППМ As Integer = 1
     ''' <summary>
     ''' Each of these arrays holds 21 entries, with indexes 0 to 20.
     ''' </summary>
