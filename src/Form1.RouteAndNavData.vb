@@ -101,8 +101,8 @@ Partial Public Class Form1
     ''' north-south ones on the map: X = 1 at a mean of 60 degrees gives 0.5.
     ''' </summary>
     Public Function Поправка_на_широту(ByVal X As Double, ByVal Широта As Double, ByVal Начальная_широта As Double) As Double 'на вход подать начальную X, широту, начальную широту. На выходе поправка на широту.
-        Dim Delta_широт As Double = (Широта + Начальная_широта) / 2
-        Поправка_на_широту = X * Math.Cos(градусы_в_радианы(Delta_широт))
+        Dim Средняя_широта As Double = (Широта + Начальная_широта) / 2
+        Поправка_на_широту = X * Math.Cos(градусы_в_радианы(Средняя_широта))
     End Function
 #End Region
 
@@ -161,16 +161,16 @@ Partial Public Class Form1
                 строка = поток.ReadLine
                 ' The brackets around the ID stop a shorter ID from matching inside a longer one.
                 If InStr(строка, "APT_ID=[" & DestinationID & "]") <> 0 Then
-                    Dim arage As String() = строка.Split("]")
+                    Dim поля As String() = строка.Split("]")
                     ' Fields are cut by fixed prefix lengths after splitting on "]", so the column
                     ' order and prefix widths must match the file exactly. The dot becomes the
                     ' current culture's decimal separator. Slot 0 takes field 1 and slot 1 takes
                     ' field 0.
-                    NDB(Количество_NDB, 0) = arage(1).Remove(0, 6).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    NDB(Количество_NDB, 1) = arage(0).Remove(0, 5).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
-                    NDB(Количество_NDB, 2) = arage(2).Remove(0, 10)
-                    NDB(Количество_NDB, 3) = arage(3).Remove(0, 7)
-                    NDB(Количество_NDB, 4) = arage(6).Remove(0, 7) / 1000
+                    NDB(Количество_NDB, 0) = поля(1).Remove(0, 6).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    NDB(Количество_NDB, 1) = поля(0).Remove(0, 5).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator)
+                    NDB(Количество_NDB, 2) = поля(2).Remove(0, 10)
+                    NDB(Количество_NDB, 3) = поля(3).Remove(0, 7)
+                    NDB(Количество_NDB, 4) = поля(6).Remove(0, 7) / 1000
                     Количество_NDB += 1
                 End If
             Loop
@@ -191,15 +191,15 @@ Partial Public Class Form1
                 ' matches. Reading one line ahead lets the checks below see the record after the
                 ' AP line.
                 If строка.StartsWith("AP;" & DepartureID) = True Then
-                    Dim arage As String() = строка.Split(";")
-                    DepartureAP = arage(2) ' название аэропорта вылета
+                    Dim поля As String() = строка.Split(";")
+                    DepartureAP = поля(2) ' название аэропорта вылета
                     считываем_полосы = False
                     строка = поток.ReadLine
                 End If
                 If строка.StartsWith("AP;" & DestinationID) = True Then
                     считываем_полосы = True
-                    Dim arage As String() = строка.Split(";")
-                    DestinationAP = arage(2) ' название аэропорта назначения
+                    Dim поля As String() = строка.Split(";")
+                    DestinationAP = поля(2) ' название аэропорта назначения
                     строка = поток.ReadLine
                 End If
                 ' Runway lines are read only while they directly follow the destination AP line;
@@ -207,13 +207,13 @@ Partial Public Class Form1
                 ' количество_полос is not reset here, so a second call appends.
                 If считываем_полосы = True Then
                     If строка.StartsWith("RW;") = True Then
-                        Dim arage() As String = строка.Split(";")
-                        номер_полосы(количество_полос) = arage(1) 'номер полосы
-                        Широта_торца_полосы(количество_полос) = arage(2).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'широта торца полосы
-                        Долгота_торца_полосы(количество_полос) = arage(3).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'долгота торца полосы
-                        частота_ИЛС_полосы(количество_полос) = arage(5) / 100 'частота ИЛС полосы если есть
-                        курс_полосы(количество_полос) = arage(6) 'курс
-                        длина_полосы(количество_полос) = arage(8) * 0.3048 'длина полосы
+                        Dim поля() As String = строка.Split(";")
+                        номер_полосы(количество_полос) = поля(1) 'номер полосы
+                        Широта_торца_полосы(количество_полос) = поля(2).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'широта торца полосы
+                        Долгота_торца_полосы(количество_полос) = поля(3).Replace(".", Globalization.NumberFormatInfo.CurrentInfo.NumberDecimalSeparator) 'долгота торца полосы
+                        частота_ИЛС_полосы(количество_полос) = поля(5) / 100 'частота ИЛС полосы если есть
+                        курс_полосы(количество_полос) = поля(6) 'курс
+                        длина_полосы(количество_полос) = поля(8) * 0.3048 'длина полосы
                         количество_полос += 1
                     Else : считываем_полосы = False
                     End If
@@ -226,70 +226,68 @@ Partial Public Class Form1
 
 #Region "Создание карт, картинок, шкал"
     Public Sub создание_карты_схемы_плана_полета()
-        Dim самая_маленькая_широта As Decimal = 0
         Dim самая_маленькая_долгота As Decimal = 0
-        Dim самая_большая_широта As Decimal = 0
+        Dim самая_маленькая_широта As Decimal = 0
         Dim самая_большая_долгота As Decimal = 0
+        Dim самая_большая_широта As Decimal = 0
         Dim I As Integer
         ' Starts at 1 because waypoint 0 is the origin, with offset 0.
         For I = 1 To wp - 1
-            Dim ВРЕМЕННАЯ_переменная1 As Decimal = (град_мин_сек_в_дес_дробь(Waypoint_долгота(I)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0)))
-            Dim ВРЕМЕННАЯ_переменная2 As Decimal = (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            ВРЕМЕННАЯ_переменная1 = Поправка_на_широту(ВРЕМЕННАЯ_переменная1, град_мин_сек_в_дес_дробь(Waypoint_широта(I)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            ' The "широта" bounds hold the east-west X offset and the "долгота" bounds the
-            ' north-south offset. Every bound starts at 0, so waypoint 0 always lies inside the
-            ' box.
-            If ВРЕМЕННАЯ_переменная1 < самая_маленькая_широта Then самая_маленькая_широта = ВРЕМЕННАЯ_переменная1
-            If ВРЕМЕННАЯ_переменная2 < самая_маленькая_долгота Then самая_маленькая_долгота = ВРЕМЕННАЯ_переменная2
-            If ВРЕМЕННАЯ_переменная1 > самая_большая_широта Then самая_большая_широта = ВРЕМЕННАЯ_переменная1
-            If ВРЕМЕННАЯ_переменная2 > самая_большая_долгота Then самая_большая_долгота = ВРЕМЕННАЯ_переменная2
+            Dim смещение_X As Decimal = (град_мин_сек_в_дес_дробь(Waypoint_долгота(I)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0)))
+            Dim смещение_Y As Decimal = (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
+            смещение_X = Поправка_на_широту(смещение_X, град_мин_сек_в_дес_дробь(Waypoint_широта(I)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
+            ' Every bound starts at 0, so waypoint 0 always lies inside the box.
+            If смещение_X < самая_маленькая_долгота Then самая_маленькая_долгота = смещение_X
+            If смещение_Y < самая_маленькая_широта Then самая_маленькая_широта = смещение_Y
+            If смещение_X > самая_большая_долгота Then самая_большая_долгота = смещение_X
+            If смещение_Y > самая_большая_широта Then самая_большая_широта = смещение_Y
         Next
-        Dim L As Decimal = Math.Abs(самая_большая_широта - самая_маленькая_широта)
-        Dim K As Decimal = Math.Abs(самая_большая_долгота - самая_маленькая_долгота)
-        Dim StartX1 As Integer = 1
-        Dim StartY1 As Integer = 50
-        Dim StartOffsetY As Integer = 0
+        Dim L As Decimal = Math.Abs(самая_большая_долгота - самая_маленькая_долгота)
+        Dim K As Decimal = Math.Abs(самая_большая_широта - самая_маленькая_широта)
+        Dim PixelsPerDegree As Integer = 1
+        Dim StartX As Integer = 50
+        Dim StartY As Integer = 0
         If L > K Then
             ' Pixels per degree so the wider span fills 400 px, rounded to Integer: a span of 2.5
             ' degrees gives 160. If every waypoint sits at the origin, both spans are 0 and this
             ' Decimal division throws.
-            StartX1 = CType((400 / L), Integer) 'вычисляем коэффициент умножения
-            StartY1 = 50 + Math.Abs(самая_маленькая_широта) * StartX1
-            StartOffsetY = самая_большая_долгота * StartX1 + 40
+            PixelsPerDegree = CType((400 / L), Integer) 'вычисляем коэффициент умножения
+            StartX = 50 + Math.Abs(самая_маленькая_долгота) * PixelsPerDegree
+            StartY = самая_большая_широта * PixelsPerDegree + 40
         Else
-            StartX1 = CType((400 / K), Integer) 'вычисляем коэффициент умножения
-            StartY1 = 100 + Math.Abs(самая_маленькая_широта) * StartX1
-            StartOffsetY = самая_большая_долгота * StartX1 + 40
+            PixelsPerDegree = CType((400 / K), Integer) 'вычисляем коэффициент умножения
+            StartX = 100 + Math.Abs(самая_маленькая_долгота) * PixelsPerDegree
+            StartY = самая_большая_широта * PixelsPerDegree + 40
         End If
         ' The height is the north-south span in pixels plus a 40 px margin at top and bottom; the
         ' width is fixed at 512.
-        Dim Bmp As New Bitmap(512, CInt(K * StartX1 + 80))
+        Dim Bmp As New Bitmap(512, CInt(K * PixelsPerDegree + 80))
         Dim g As Graphics = Graphics.FromImage(Bmp)
-        g.DrawRectangle(Pens.Black, 0, 0, 511, K * StartX1 + 79)
+        g.DrawRectangle(Pens.Black, 0, 0, 511, K * PixelsPerDegree + 79)
         Dim Pen_Blue As New Pen(Color.Blue, 2) 'Карандаш для линий маршрута
         For I = 0 To wp - 1
             Dim aX2 As Decimal = град_мин_сек_в_дес_дробь(Waypoint_долгота(I)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0))
             aX2 = Поправка_на_широту(aX2, град_мин_сек_в_дес_дробь(Waypoint_широта(I)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            aX2 = StartY1 + aX2 * StartX1
-            ' Subtracting from StartOffsetY puts north up, since screen Y grows downward.
-            Dim aY2 As Decimal = StartOffsetY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * StartX1
+            aX2 = StartX + aX2 * PixelsPerDegree
+            ' Subtracting from StartY puts north up, since screen Y grows downward.
+            Dim aY2 As Decimal = StartY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * PixelsPerDegree
             ' The first point has no predecessor, so no line is drawn to it.
             If I = 0 Then Continue For
             Dim aX1 As Decimal = град_мин_сек_в_дес_дробь(Waypoint_долгота(I - 1)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0))
             aX1 = Поправка_на_широту(aX1, град_мин_сек_в_дес_дробь(Waypoint_широта(I - 1)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            aX1 = StartY1 + aX1 * StartX1
-            Dim aY1 As Decimal = StartOffsetY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I - 1)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * StartX1
+            aX1 = StartX + aX1 * PixelsPerDegree
+            Dim aY1 As Decimal = StartY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I - 1)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * PixelsPerDegree
             aX2 = град_мин_сек_в_дес_дробь(Waypoint_долгота(I)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0))
             aX2 = Поправка_на_широту(aX2, град_мин_сек_в_дес_дробь(Waypoint_широта(I)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            aX2 = StartY1 + aX2 * StartX1
-            aY2 = StartOffsetY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * StartX1
+            aX2 = StartX + aX2 * PixelsPerDegree
+            aY2 = StartY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * PixelsPerDegree
             g.DrawLine(Pen_Blue, aX1, aY1, aX2, aY2)
         Next
         For I = 0 To wp - 1
             Dim aX1 As Decimal = град_мин_сек_в_дес_дробь(Waypoint_долгота(I)) - град_мин_сек_в_дес_дробь(Waypoint_долгота(0))
             aX1 = Поправка_на_широту(aX1, град_мин_сек_в_дес_дробь(Waypoint_широта(I)), град_мин_сек_в_дес_дробь(Waypoint_широта(0)))
-            aX1 = StartY1 + aX1 * StartX1
-            Dim aY1 As Decimal = StartOffsetY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * StartX1
+            aX1 = StartX + aX1 * PixelsPerDegree
+            Dim aY1 As Decimal = StartY - (град_мин_сек_в_дес_дробь(Waypoint_широта(I)) - град_мин_сек_в_дес_дробь(Waypoint_широта(0))) * PixelsPerDegree
             g.FillEllipse(Brushes.Red, aX1 - 4, aY1 - 4, 8, 8)
             g.DrawEllipse(Pens.DarkRed, aX1 - 4, aY1 - 4, 8, 8)
             g.FillEllipse(Brushes.White, aX1 - 3, aY1 - 3, 3, 3)
@@ -302,8 +300,8 @@ Partial Public Class Form1
         Bmp.Dispose()
     End Sub
     Public Sub Создание_картинки_полосы_на_компасе()
-        Dim ProgressBmp As New Bitmap(218, 218)
-        Dim g As Graphics = Graphics.FromImage(ProgressBmp)
+        Dim Bmp As New Bitmap(218, 218)
+        Dim g As Graphics = Graphics.FromImage(Bmp)
         Dim Compas As New Bitmap(My.Resources.Compas)
         Dim Runway As New Bitmap(My.Resources.Runway)
         Dim center As New Bitmap(My.Resources.Center)
@@ -328,12 +326,12 @@ Partial Public Class Form1
         ' 109.
         g.TranslateTransform(-11, -11)
         g.DrawImage(center, 0, 0)
-        ProgressBmp.Save(Appfolder & "\" & "Runways" & Номер & ".png")
+        Bmp.Save(Appfolder & "\" & "Runways" & Номер & ".png")
         g.Dispose()
         Compas.Dispose()
         Runway.Dispose()
         center.Dispose()
-        ProgressBmp.Dispose()
+        Bmp.Dispose()
     End Sub
 #End Region
 
