@@ -16,14 +16,14 @@ Partial Public Class Form1
         Протяженность_трассы = 0
 
         ' Нужно для записи на диск в кодировке Windows-1251.
-        Dim utfEncoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
+        Dim encoding As System.Text.Encoding = System.Text.Encoding.GetEncoding(1251)
 
         ' AircraftPath is concatenated with "\l1011_check.htm", so it must not end with a
         ' backslash. A path picked in the folder dialog never does.
         If IO.Directory.Exists(AircraftPath) Then
 
 
-            Dim objWriter As New System.IO.StreamWriter(AircraftPath & "\l1011_check.htm", False, utfEncoding)
+            Dim objWriter As New System.IO.StreamWriter(AircraftPath & "\l1011_check.htm", False, encoding)
             objWriter.WriteLine("<meta http-equiv=""Content-Type"" content=""text/html; charset=windows-1251"">" & vbNewLine &
                                 "<style type=""text/css"" media=""all"">" & vbNewLine &
                                 "body {font: 12px Arial; color: #272723; margin-top:0;}" & vbNewLine &
@@ -80,7 +80,7 @@ Partial Public Class Form1
                 удаление_файлов_из_папки(simroot & "Civa\ADEU")
                 ' Every file in Civa\ADEU is deleted just before this point, so nothing from an
                 ' earlier plan is left beside the new MAIN_PLAN.AWC.
-                Dim objWriter_awc As New System.IO.StreamWriter(simroot & "Civa\ADEU\MAIN_PLAN.AWC", False, utfEncoding)
+                Dim objWriter_awc As New System.IO.StreamWriter(simroot & "Civa\ADEU\MAIN_PLAN.AWC", False, encoding)
 
 
                 objWriter.WriteLine("<b>Route:&nbsp;&nbsp;</b>" & Избавляемся_от_регистра(DepartureAP) & "(" & DepartureID & ") &nbsp;–&nbsp;&nbsp;" & Избавляемся_от_регистра(DestinationAP) & "(" & DestinationID & ")<br>")
@@ -109,7 +109,7 @@ Partial Public Class Form1
                 '19-27 = i+3;  без insert
                 '28-36 = i+4;  с insert
 
-                Dim i1, i2 As Integer
+                Dim последний_отрезок, два_последних_отрезка As Integer
                 Dim i As Integer
 
                 ' Position numbers 10, 20 and 30 are skipped. For example, i = 8 prints 9, i = 9
@@ -196,18 +196,17 @@ Partial Public Class Form1
 
                 Эшелон_слишком_мал = False
 
-                ' i1 is the final leg into the destination, and i2 covers the last two legs. At
-                ' least two points are needed, because with wp below 2 the index is negative and
-                ' this line throws. With exactly two points i2 equals i1, so that single leg must
-                ' also reach 180 km.
-                i1 = Дистанция(Waypoint_широта(wp - 2), Waypoint_долгота(wp - 2), Waypoint_широта(wp - 1), Waypoint_долгота(wp - 1))
-                i2 = i1
+                ' At least two points are needed, because with wp below 2 the index is negative and
+                ' this line throws. With exactly two points both distances are the single leg, so it
+                ' must also reach 180 km.
+                последний_отрезок = Дистанция(Waypoint_широта(wp - 2), Waypoint_долгота(wp - 2), Waypoint_широта(wp - 1), Waypoint_долгота(wp - 1))
+                два_последних_отрезка = последний_отрезок
                 If wp > 2 Then
-                    i2 = i1 + Дистанция(Waypoint_широта(wp - 3), Waypoint_долгота(wp - 3), Waypoint_широта(wp - 2), Waypoint_долгота(wp - 2))
+                    два_последних_отрезка = последний_отрезок + Дистанция(Waypoint_широта(wp - 3), Waypoint_долгота(wp - 3), Waypoint_широта(wp - 2), Waypoint_долгота(wp - 2))
 
                 End If
 
-                If i1 < 70 Or i2 < 180 Or wp > 9 Or CruisingAlt < 30000 Then
+                If последний_отрезок < 70 Or два_последних_отрезка < 180 Or wp > 9 Or CruisingAlt < 30000 Then
                 End If
 
                 Полос_меньше_трех = True
@@ -242,7 +241,7 @@ Partial Public Class Form1
                 Читаем_PPT_NDB()
                 ' These are the same four conditions that are tested one by one below. Each
                 ' failing condition adds its own reason line.
-                If i1 < 70 Or i2 < 180 Or wp > 9 Or CruisingAlt < 30000 Then
+                If последний_отрезок < 70 Or два_последних_отрезка < 180 Or wp > 9 Or CruisingAlt < 30000 Then
                     objWriter.WriteLine("<br><br><b>The approaches were not calculated for the following reason:</b>")
                 End If
 
@@ -259,14 +258,14 @@ Partial Public Class Form1
                     objWriter.WriteLine("<br>Number of WPs more than 9.")
                 End If
 
-                If i1 < 70 Then
+                If последний_отрезок < 70 Then
                     Эшелон_слишком_мал = True
-                    ' Waypoint(wp - 2) is the last point before the destination, and i1 is
+                    ' Waypoint(wp - 2) is the last point before the destination, and последний_отрезок is
                     ' measured from it.
                     objWriter.WriteLine("<br>Way point <font color = red><b>" & """" & Waypoint(wp - 2) & """" & "</b></font> is too close to the destination airport. For approaches to be calculated, this point must be removed.")
                 End If
 
-                If i2 < 180 Then
+                If два_последних_отрезка < 180 Then
                     Эшелон_слишком_мал = True
                     ' With only two points there is no wp - 3, and the departure is the point too close.
                     objWriter.WriteLine("<br>Way point <font color = red><b>" & """" & Waypoint(Math.Max(wp - 3, 0)) & """" & "</b></font> is too close to the destination airport. For approaches to be calculated, this point must be removed.")
@@ -430,16 +429,16 @@ Partial Public Class Form1
         If Больше_не_показывать_про_стоянку = True Then
             копирование_стоянки()
         Else
-            Dim a As Microsoft.VisualBasic.MsgBoxResult
-            a = MsgBox("Нажав на эту кнопку можно изменить стоянку отправления. Необходимость может возникнуть, если вы создали план полета из исходного, нажав кнопку ""Обратно"". В этом случае стартовой стоянкой всегда назначается GATE1, однако такой стоянки может реально не быть в аэропорту. " & vbNewLine & vbNewLine & "Изменить стоянку в P3D можно при загрузке плана в симулятор. В FSX, к сожалению, такой возможности нет. Поэтому единственный вариант - это заимствовать стоянку из другого плана полета с тем же аэропортом отправления. Если такого плана еще нет, вы можете создать в FSX временный план полета, в котором задать аэропорт отправления и стоянку. Потом при нажатии этой кнопки выбрать созданный план, и стоянка скопируется из него." & vbNewLine & vbNewLine & "Нажмите ""Нет"", чтобы больше не получать это сообщение.", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, "Внимание!")
+            Dim MsgBox_стоянка As Microsoft.VisualBasic.MsgBoxResult
+            MsgBox_стоянка = MsgBox("Нажав на эту кнопку можно изменить стоянку отправления. Необходимость может возникнуть, если вы создали план полета из исходного, нажав кнопку ""Обратно"". В этом случае стартовой стоянкой всегда назначается GATE1, однако такой стоянки может реально не быть в аэропорту. " & vbNewLine & vbNewLine & "Изменить стоянку в P3D можно при загрузке плана в симулятор. В FSX, к сожалению, такой возможности нет. Поэтому единственный вариант - это заимствовать стоянку из другого плана полета с тем же аэропортом отправления. Если такого плана еще нет, вы можете создать в FSX временный план полета, в котором задать аэропорт отправления и стоянку. Потом при нажатии этой кнопки выбрать созданный план, и стоянка скопируется из него." & vbNewLine & vbNewLine & "Нажмите ""Нет"", чтобы больше не получать это сообщение.", MsgBoxStyle.YesNoCancel Or MsgBoxStyle.Information, "Внимание!")
 
-            If a = MsgBoxResult.Yes Then
+            If MsgBox_стоянка = MsgBoxResult.Yes Then
                 копирование_стоянки()
-            ElseIf a = MsgBoxResult.No Then
+            ElseIf MsgBox_стоянка = MsgBoxResult.No Then
                 Больше_не_показывать_про_стоянку = True
                 обновление_файла_конфига()
                 копирование_стоянки()
-            ElseIf a = MsgBoxResult.Cancel Then
+            ElseIf MsgBox_стоянка = MsgBoxResult.Cancel Then
             End If
         End If
 
