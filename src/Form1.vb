@@ -74,8 +74,8 @@ Partial Public Class Form1
     Dim NDB(50, 4) As String
     Dim Количество_NDB As Integer
     Dim newPoint As System.Drawing.Point = New Point
-    Dim a As Integer
-    Dim b As Integer
+    Dim смещение_курсора_X As Integer
+    Dim смещение_курсора_Y As Integer
     Dim logging As Boolean = False
     Dim Desktop As String = Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory)
     Dim Путь_к_логу As String = Desktop & "\FlifhtTablet_log.log"
@@ -139,8 +139,8 @@ Partial Public Class Form1
 
     Private Sub Form1_MouseDown(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseDown, Me.MouseDown
         ' Stores the cursor offset inside the form when the button is pressed.
-        a = Control.MousePosition.X - Me.Location.X
-        b = Control.MousePosition.Y - Me.Location.Y
+        смещение_курсора_X = Control.MousePosition.X - Me.Location.X
+        смещение_курсора_Y = Control.MousePosition.Y - Me.Location.Y
     End Sub
 
     Private Sub Form1_MouseMove(ByVal sender As System.Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles MyBase.MouseMove, Me.MouseMove
@@ -148,8 +148,8 @@ Partial Public Class Form1
             newPoint = Control.MousePosition
             ' Keeping that offset while dragging stops the form from jumping so its corner sits
             ' under the cursor.
-            newPoint.X -= a
-            newPoint.Y -= b
+            newPoint.X -= смещение_курсора_X
+            newPoint.Y -= смещение_курсора_Y
             Me.Location = newPoint
         End If
     End Sub
