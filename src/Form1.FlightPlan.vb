@@ -126,8 +126,6 @@ Partial Public Class Form1
         OpenFileDialog2.InitialDirectory = Путь_к_планам
         OpenFileDialog2.FileName = ""
 
-        ' OkCancel (1) plus AbortRetryIgnore (2) gives style 3, the Yes/No/Cancel button set, so
-        ' the result is compared with vbYes, vbNo and vbCancel.
         If OpenFileDialog2.ShowDialog = Windows.Forms.DialogResult.Cancel Then
             Exit Sub
         End If
@@ -170,7 +168,7 @@ Partial Public Class Form1
             Dim MsgBox_обратный_полет_есть As MsgBoxResult
             MsgBox_обратный_полет_есть = MsgBox("План """ & новое_имя_файла.Replace(".PLN", "") & """ уже существует." & vbNewLine & vbNewLine & "Нажмите ""Да"", чтобы загрузить существующий план " &
                             "или ""Нет"", чтобы создать новый обратный план на основе открытого плана.", _
-                             MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Information, "Внимание!")
+                             MsgBoxStyle.YesNoCancel + MsgBoxStyle.Information, "Внимание!")
 
             ' Yes loads the existing plan and Cancel keeps the open one. Both skip plan creation
             ' and the GATE 1 notice.
@@ -217,7 +215,7 @@ Partial Public Class Form1
         Dim MsgBox_высота_обратного_полета As MsgBoxResult
 
         MsgBox_высота_обратного_полета = MsgBox("Изменить эшелон " & CruisingAlt & " ft на рекомендуемый для обратного полета " & Эшелон_обратного_полета & " ft?", _
-                MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Information, "Внимание!")
+                MsgBoxStyle.YesNoCancel + MsgBoxStyle.Information, "Внимание!")
 
         If MsgBox_высота_обратного_полета = vbYes Then
             Создаем_обратный_план(Эшелон_обратного_полета)
@@ -492,7 +490,7 @@ Partial Public Class Form1
         Dim MsgBox_высота As MsgBoxResult
 
         MsgBox_высота = MsgBox("Эшелон " & CruisingAlt & " ft в выбранном плане слишком низкий для данного типа самолета. Задать оптимальный эшелон для этого плана полета?", _
-                      MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Information, "Внимание!")
+                      MsgBoxStyle.YesNoCancel + MsgBoxStyle.Information, "Внимание!")
 
         If MsgBox_высота = vbYes Then
 
@@ -567,7 +565,7 @@ Partial Public Class Form1
     Sub Смена_типа_плана()
         Dim MsgBox_тип_полета As MsgBoxResult
         MsgBox_тип_полета = MsgBox("Выбранный план имеет тип VFR (по правилам визуального полета). Если вы полетите по правилам визуального полета, вас не будут контролировать диспетчеры, а посадку разрешат только в случае ПМУ (простых метео условий). Для данного типа самолета требуется летать по правилам полета по приборам (IFR). Изменить тип плана?", _
-                      MsgBoxStyle.OkCancel + MsgBoxStyle.AbortRetryIgnore + MsgBoxStyle.Information, "Внимание!")
+                      MsgBoxStyle.YesNoCancel + MsgBoxStyle.Information, "Внимание!")
 
         If MsgBox_тип_полета = vbYes Then
 
