@@ -1,10 +1,6 @@
 Partial Public Class Form1
     Inherits Form
 
-    ' Declare Variables here
-
-
-
     ''' <summary>
     ''' Builds the pattern for one runway index: turn points, TOD and markers. It appends the
     ''' briefing section and writes the approach waypoint file. wp-1 is the last route waypoint and
@@ -242,16 +238,8 @@ SKIP2:
         HtmlWriter.WriteLine("</tr>")
 
 
-        Dim RwyNo As String = ""
-
-
         ' With 20 no rows go into the approach file, but it is still opened without append, so it
         ' ends up empty.
-        If номер_подхода_извне = 20 Then
-            RwyNo = ""
-        Else
-            RwyNo = CStr(номер_подхода_извне)
-        End If
 
 
         ' The table starts one number before Порядковый_номер_ППМ, or two before it when TOD lies

@@ -1,5 +1,3 @@
-Imports L1011FlightTablet_v1_1.Form1
-Imports System.IO.Ports
 Imports System.Drawing.Drawing2D
 Partial Public Class Form1
     Inherits System.Windows.Forms.Form
@@ -50,8 +48,6 @@ Partial Public Class Form1
 
         Dim X16 As Decimal '- расстояние, которое пролетает самолёт между точками, 1-6
         Dim Y16 As Decimal '- расстояние, которое пролетает самолёт между точками, 1-6
-        Dim X26 As Decimal ' расстояние, которое пролетает самолёт между точками, 2-6 или 3-6
-        Dim Y26 As Decimal ' расстояние, которое пролетает самолёт между точками, 2-6 или 3-6
         Dim dX_6и1 As Decimal '- расстояние, которое пролетает самолёт между точками, 6-1
         Dim dY_6и1 As Decimal '- расстояние, которое пролетает самолёт между точками, 6-1
         Dim dX_6и2 As Decimal '- расстояние, которое пролетает самолёт между точками, 6-2

@@ -58,7 +58,7 @@ Partial Public Class Form1
                     Case 33000
                         Expected_altitude = 10100
                     Case Else
-                        Expected_altitude = CInt(CruisingAlt * 0.306)
+                        Expected_altitude = CruisingAlt * 0.306
                 End Select
 
                 Читаем_ARPT_RWY()

@@ -103,7 +103,7 @@ Partial Public Class Form1
         диаграмма_топлива_размер.Width = Val(TextBox_Total_load.Text) / 1000
         PictureBox_Total_Load.Left = диаграмма_топлива_положение.X
         PictureBox_Total_Load.Size = диаграмма_топлива_размер
-        TextBox_взлетный_вес.Text = CStr(вес_фактический)
+        TextBox_взлетный_вес.Text = вес_фактический
 
         'смещаем заливку веса топлива к полоске всей нагрузки
         диаграмма_топлива_положение.X = 275 + CInt(Val(TextBox_Total_Load.Text) / 1000)

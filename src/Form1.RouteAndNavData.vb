@@ -93,8 +93,7 @@ Partial Public Class Form1
         ' rounds to Integer: 80 and 100 give 90, 350 and 10 give 0.
         If Курс_на_точку2 - Курс_на_точку_оригинал > 180 Then Курс_на_точку2 -= 360
         If Курс_на_точку_оригинал - Курс_на_точку2 > 180 Then Курс_на_точку2 += 360
-        Dim итоговый_результат As Integer = ((Курс_на_точку_оригинал + Курс_на_точку2) / 2 + 360) Mod 360
-        Return итоговый_результат
+        Return ((Курс_на_точку_оригинал + Курс_на_точку2) / 2 + 360) Mod 360
     End Function
     ''' <summary>
     ''' Scales a longitude difference by the cosine of the mean latitude so east-west degrees match
@@ -251,11 +250,11 @@ Partial Public Class Form1
             ' Pixels per degree so the wider span fills 400 px, rounded to Integer: a span of 2.5
             ' degrees gives 160. If every waypoint sits at the origin, both spans are 0 and this
             ' Decimal division throws.
-            PixelsPerDegree = CType((400 / L), Integer) 'вычисляем коэффициент умножения
+            PixelsPerDegree = 400 / L 'вычисляем коэффициент умножения
             StartX = 50 + Math.Abs(самая_маленькая_долгота) * PixelsPerDegree
             StartY = самая_большая_широта * PixelsPerDegree + 40
         Else
-            PixelsPerDegree = CType((400 / K), Integer) 'вычисляем коэффициент умножения
+            PixelsPerDegree = 400 / K 'вычисляем коэффициент умножения
             StartX = 100 + Math.Abs(самая_маленькая_долгота) * PixelsPerDegree
             StartY = самая_большая_широта * PixelsPerDegree + 40
         End If
